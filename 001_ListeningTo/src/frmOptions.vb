@@ -1,0 +1,145 @@
+Imports WMPBlogger
+
+Partial Public Class frmOptions
+   Public Sub DataExchangeIn(ByRef appSettings As Settings)
+      With appSettings
+         messengerFormat.Text = .MessengerNameFormat
+         noMusicName.Text = .NoMusicName
+         hotkeyFormat.Text = .HotKeyFormat
+         hotKey.Text = .HotKeyKey
+
+         If .sigFiles Is Nothing Then .sigFiles = New SignatureFileCollection
+
+         Me.m_SigFiles = .sigFiles
+
+            ' The signature boxes below bind to the same list through the same BindingContext, so
+            ' they follow this manager's Position as the nav bar moves.
+            Me.navigateSignatures.BindingManager = CType(Me.BindingContext(m_SigFiles), CurrencyManager)
+
+            Me.sigFormat.DataBindings.Add("Text", m_SigFiles, "NameFormat")
+            Me.fileName.DataBindings.Add("Text", m_SigFiles, "FileName")
+            Me.sigNoMusic.DataBindings.Add("Text", m_SigFiles, "NoMusicName")
+
+         CTRLKey.Checked = .HotKeyCTRL
+         ALTKey.Checked = .HotKeyALT
+         windowsKey.Checked = .HotKeyWINDOWS
+         SHIFTKey.Checked = .HotKeySHIFT
+         hotKeyboardCode.Text = CStr(.HotKeyCode)
+
+         DoPreview()
+      End With
+   End Sub
+
+   Private Sub DoPreview()
+      If Not musicInfo Is Nothing Then
+         previewFormat.Text = musicInfo.ToString(messengerFormat.Text)
+         hotkeyFormatPreview.Text = musicInfo.ToString(hotkeyFormat.Text)
+         Me.sigPreview.Text = Me.musicInfo.ToString(Me.sigFormat.Text)
+      End If
+   End Sub
+
+   Public Sub DataExchangeOut(ByRef appSettings As Settings)
+      ' Commits edits still pending in the bound signature boxes to the current record, so the
+      ' last values typed there are kept when the settings are saved.
+      Me.navigateSignatures.BindingManager.EndCurrentEdit()
+      With appSettings
+         .MessengerNameFormat = messengerFormat.Text
+         .NoMusicName = noMusicName.Text
+         .HotKeyFormat = hotkeyFormat.Text
+         .HotKeyKey = hotKey.Text
+         .HotKeyCTRL = CTRLKey.Checked
+         .HotKeyALT = ALTKey.Checked
+         .HotKeyWINDOWS = windowsKey.Checked
+         .HotKeySHIFT = SHIFTKey.Checked
+         .HotKeyCode = CInt(hotKeyboardCode.Text)
+         hotKeyboardCode.Text = CStr(.HotKeyCode)
+
+         DoPreview()
+      End With
+   End Sub
+
+   Public WithEvents musicInfo As New WMPBloggerInfo
+   Private m_SigFiles As SignatureFileCollection
+
+   Public Sub New()
+      MyBase.New()
+
+      'This call is required by the Windows Form Designer.
+      InitializeComponent()
+
+      'Add any initialization after the InitializeComponent() call
+
+   End Sub
+
+   Private Sub hotKey_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles hotKey.KeyDown
+      hotKey.Text = ""
+      ' The key is stored as its Keys number, e.g. F5 gives 116.
+      hotKeyboardCode.Text = CStr(e.KeyCode)
+   End Sub
+
+   Private Delegate Sub DoPreviewDelegate()
+   Private Sub musicInfo_MediaChange(ByVal sender As Object, ByVal e As MediaChangedEventArgs) Handles musicInfo.MediaChange
+      If Not CType(Me.Handle, Int64) = 0 Then
+         ' Invoke runs DoPreview on the form's thread, because the media event may be raised from
+         ' another thread.
+         Me.Invoke(New DoPreviewDelegate(AddressOf Me.DoPreview))
+      End If
+   End Sub
+
+   ''' <summary>
+   ''' Handles both format boxes; sigPreview is refreshed only when these boxes change, the media
+   ''' changes or settings are exchanged.
+   ''' </summary>
+   Private Sub messengerFormat_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles hotkeyFormat.TextChanged, messengerFormat.TextChanged
+      Me.DoPreview()
+   End Sub
+
+   Private Sub delSignature_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles delSignature.Click
+      Me.navigateSignatures.BindingManager.RemoveAt(Me.navigateSignatures.BindingManager.Position)
+      ' Refresh redraws the nav bar and bound boxes for the new position and count.
+      Me.navigateSignatures.BindingManager.Refresh()
+   End Sub
+
+   Private Sub newSignature_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles newSignature.Click
+      Dim sigFile As New SignatureFile
+      Dim idx As Integer
+      With sigFile
+         .FileName = "default.htm"
+         .NameFormat = "{Author} {Title} {Album}"
+         .NoMusicName = Environment.UserName
+      End With
+      idx = Me.m_SigFiles.Add(sigFile)
+      Me.navigateSignatures.BindingManager.Refresh()
+   End Sub
+
+   ''' <summary>
+   ''' With no binding manager, all signature controls are disabled, including Add; with an empty
+   ''' list, only Add is enabled.
+   ''' </summary>
+   Private Sub navigateSignatures_UIUpdateNotification(ByVal sender As Object, ByVal e As System.EventArgs) Handles navigateSignatures.UIUpdateNotification
+      If Not Me.navigateSignatures.BindingManager Is Nothing Then
+         If Me.navigateSignatures.BindingManager.Count = 0 Then
+            Me.sigFormat.Enabled = False
+            Me.sigNoMusic.Enabled = False
+            Me.newSignature.Enabled = True
+            Me.delSignature.Enabled = False
+            Me.fileName.Enabled = False
+            Me.getFileName.Enabled = False
+         Else
+            Me.sigFormat.Enabled = True
+            Me.sigNoMusic.Enabled = True
+            Me.newSignature.Enabled = True
+            Me.delSignature.Enabled = True
+            Me.fileName.Enabled = True
+            Me.getFileName.Enabled = True
+         End If
+      Else
+         Me.sigFormat.Enabled = False
+         Me.sigNoMusic.Enabled = False
+         Me.newSignature.Enabled = False
+         Me.delSignature.Enabled = False
+         Me.fileName.Enabled = False
+         Me.getFileName.Enabled = False
+      End If
+   End Sub
+End Class

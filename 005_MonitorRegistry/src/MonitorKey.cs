@@ -1,0 +1,113 @@
+using System;
+using System.Reflection;
+using System.Threading;
+using Microsoft;
+using Microsoft.Win32;
+
+namespace MonitorRegistry
+{
+    /// <summary>
+    /// Summary description for MonitorKey.
+    /// </summary>
+    public class MonitorKey
+    {
+        private EventHandler KeyChangedEvent;
+        public virtual event EventHandler KeyChanged
+        {
+            [System.Runtime.CompilerServices.MethodImplAttribute(
+                System.Runtime.CompilerServices.MethodImplOptions.Synchronized)]
+            add
+            {
+                KeyChangedEvent += value;
+            }
+            [System.Runtime.CompilerServices.MethodImplAttribute(
+                System.Runtime.CompilerServices.MethodImplOptions.Synchronized)]
+            remove
+            {
+                KeyChangedEvent -= value;
+            }
+        }
+
+        /// <summary>
+        /// Constructor for MonitorKey, this will only monitor
+        /// a subkey's lastwrite time.
+        /// </summary>
+        /// <param name="key"></param>
+        public MonitorKey(string key, RegistryKey rootkey)
+        {
+            this.m_SubKey = key;
+            this.m_RootKey = rootkey;
+        }
+
+        // Start Continuous monitoring
+        public void StartLoop() 
+        {
+            // Never returns and ignores failures, so a failing notify call is retried immediately
+            // in a tight loop.
+            while (true)
+                this.WaitForChange();
+        }
+
+        // Does a single call to RegNotifyChangeKeyValue and waits until a key is changed.
+        private bool WaitForChange()
+        {
+            int result;
+            FieldInfo field;
+            IntPtr keyHandle;
+
+            // Create an autoreset event to wait for the key to change.
+            AutoResetEvent Handle = new AutoResetEvent(false);
+
+            // Open the subkey for reading...  note this doesn't make sense;
+            // but RegNotifyChangeKeyValue requires a KEY_QUERY_VALUE
+            // to be passed in with the hkey.  Why this is needed...god only knows.
+            RegistryKey tmp;
+            // Reopened on every wait, so a missing subkey yields null here.
+            tmp = this.m_RootKey.OpenSubKey(this.m_SubKey, false);
+
+            // Get a IntPtr to the hkey to pass in
+            var rkType = typeof(RegistryKey);
+            // RegistryKey exposes no public native handle, so the private field is read by
+            // reflection.
+            field = rkType.GetField("hkey", BindingFlags.Instance | BindingFlags.NonPublic);
+            // A null handle falls back to a zero IntPtr rather than throwing at this step.
+            keyHandle = (IntPtr)(field.GetValue(tmp) ?? Activator.CreateInstance(typeof(IntPtr)));             
+
+            // Watches the whole subtree for name, attribute, value and security changes,
+            // signalling the event asynchronously.
+            result = NativeMethods.RegNotifyChangeKeyValue(
+                keyHandle,
+                true,
+                NativeMethods.NotifyFilterFlags.REG_NOTIFY_CHANGE_NAME |
+                NativeMethods.NotifyFilterFlags.REG_NOTIFY_CHANGE_ATTRIBUTES |
+                NativeMethods.NotifyFilterFlags.REG_NOTIFY_CHANGE_LAST_SET |
+                NativeMethods.NotifyFilterFlags.REG_NOTIFY_CHANGE_SECURITY,
+                Handle.Handle,
+                true);
+
+            if (result == 0)
+            {
+                // Blocks the calling thread until the event is signalled; there is no timeout.
+                Handle.WaitOne();
+
+                // Read once under no lock, so a handler removed concurrently may still be invoked.
+                if (this.KeyChangedEvent != null)
+                {
+                    // Trigger the Event
+                    this.KeyChangedEvent(this, new EventArgs());
+                }
+                return (true);
+
+            }
+            else
+            {
+                // A nonzero result is only written to debug output; no event is raised.
+                System.Diagnostics.Debug.WriteLine(result);
+                return (false);
+            }
+        }
+
+        private string m_SubKey;
+        private RegistryKey m_RootKey;
+    }
+}
