@@ -28,6 +28,12 @@ Public Class WMPBloggerInfo
     Private m_MetadataAvailable As Boolean
     Dim newThread As Thread
 
+    Public Sub New()
+        mk = New MonitorKey("Software\Microsoft\MediaPlayer\CurrentMetadata", Registry.CurrentUser)
+        newThread = New Thread(AddressOf mk.StartLoop)
+        newThread.Start()
+    End Sub
+
     Public Property MetadataAvailable() As Boolean
         Get
             Return m_MetadataAvailable

@@ -70,8 +70,9 @@ namespace MonitorRegistry
             // RegistryKey exposes no public native handle, so the private field is read by
             // reflection.
             field = rkType.GetField("hkey", BindingFlags.Instance | BindingFlags.NonPublic);
-            // A null handle falls back to a zero IntPtr rather than throwing at this step.
-            keyHandle = (IntPtr)(field.GetValue(tmp) ?? Activator.CreateInstance(typeof(IntPtr)));             
+            // The field holds a SafeRegistryHandle; where there is no such field or handle, a zero
+            // IntPtr is passed instead.
+            keyHandle = (field?.GetValue(tmp) as System.Runtime.InteropServices.SafeHandle)?.DangerousGetHandle() ?? IntPtr.Zero;
 
             // Watches the whole subtree for name, attribute, value and security changes,
             // signalling the event asynchronously.
