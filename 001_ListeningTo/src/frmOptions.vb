@@ -68,6 +68,9 @@ Partial Public Class frmOptions
       InitializeComponent()
 
       'Add any initialization after the InitializeComponent() call
+      ' Under Mono, scaling from AutoScaleBaseSize at load stretches the tab pages' anchored
+      ' controls twice and pushes Add and Delete out of view, so the designed sizes are kept.
+      Me.AutoScale = False
 
    End Sub
 
@@ -79,19 +82,29 @@ Partial Public Class frmOptions
 
    Private Delegate Sub DoPreviewDelegate()
    Private Sub musicInfo_MediaChange(ByVal sender As Object, ByVal e As MediaChangedEventArgs) Handles musicInfo.MediaChange
-      If Not CType(Me.Handle, Int64) = 0 Then
+      If Me.IsHandleCreated Then
          ' Invoke runs DoPreview on the form's thread, because the media event may be raised from
          ' another thread.
          Me.Invoke(New DoPreviewDelegate(AddressOf Me.DoPreview))
+      Else
+         ' With no window yet (or none since Mono closed the dialog), reading Handle here would
+         ' create one on this thread; the previews are set for the next showing instead.
+         Me.DoPreview()
       End If
    End Sub
 
    ''' <summary>
-   ''' Handles both format boxes; sigPreview is refreshed only when these boxes change, the media
-   ''' changes or settings are exchanged.
+   ''' Handles the three format boxes; the bound sigFormat box also changes as the nav bar moves.
    ''' </summary>
-   Private Sub messengerFormat_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles hotkeyFormat.TextChanged, messengerFormat.TextChanged
+   Private Sub messengerFormat_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles hotkeyFormat.TextChanged, messengerFormat.TextChanged, sigFormat.TextChanged
       Me.DoPreview()
+   End Sub
+
+   Private Sub getFileName_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles getFileName.Click
+      If Me.openFile.ShowDialog() = DialogResult.OK Then
+         Me.fileName.Text = Me.openFile.FileName
+         Me.fileName.DataBindings("Text").WriteValue()
+      End If
    End Sub
 
    Private Sub delSignature_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles delSignature.Click

@@ -87,31 +87,37 @@ Public Class WMPBloggerInfo
     ''' the stored fields are Nothing, so any non-empty reading counts as a change.
     ''' </summary>
     Public Sub RefreshMetaData()
-        Dim sKey As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\Microsoft\MediaPlayer\CurrentMetadata", False)
-
         Dim strAlbum As String
         Dim strAuthor As String
         Dim strDurationString As String
         Dim strTitle As String
         Dim blAvailable As Boolean
 
-        ' A key with no values means no metadata. The reads below then return the placeholder
-        ' defaults, so the stored fields hold "No Album" and the like.
-        If sKey.GetValueNames().GetLength(0) = 0 Then
-            'MetaData Not avaialable (wmp just closed, sending done blank cuz it better not be doing that)
-            blAvailable = False
+        ' Under Mono, closing a key drops every open handle to it in this process, so the reads
+        ' and the close are done under the same lock as MonitorKey's.
+        SyncLock Registry.CurrentUser
+            Dim sKey As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\Microsoft\MediaPlayer\CurrentMetadata", False)
 
-        Else
-            'Meta Data 
-            blAvailable = True
+            ' A key with no values means no metadata. The reads below then return the placeholder
+            ' defaults, so the stored fields hold "No Album" and the like.
+            If sKey.GetValueNames().GetLength(0) = 0 Then
+                'MetaData Not avaialable (wmp just closed, sending done blank cuz it better not be doing that)
+                blAvailable = False
 
-        End If
-        With sKey
-            strAlbum = .GetValue("Album", "No Album")
-            strAuthor = .GetValue("Author", "No Author")
-            strDurationString = .GetValue("durationString", "No Duration")
-            strTitle = .GetValue("Title", "No Title")
-        End With
+            Else
+                'Meta Data 
+                blAvailable = True
+
+            End If
+            With sKey
+                strAlbum = .GetValue("Album", "No Album")
+                strAuthor = .GetValue("Author", "No Author")
+                strDurationString = .GetValue("durationString", "No Duration")
+                strTitle = .GetValue("Title", "No Title")
+            End With
+            ' Closing the key lets the next read see the registry as it is then.
+            sKey.Close()
+        End SyncLock
 
         'MetaData has changed or is available
         'Check to see if its the same...

@@ -90,6 +90,11 @@ namespace MonitorRegistry
             {
                 // Blocks the calling thread until the event is signalled; there is no timeout.
                 Handle.WaitOne();
+                // Closed once the change is seen: under Mono a key left open keeps its first
+                // reading for every later open of it in this process, and closing it drops every
+                // open handle to that key, so readers of the same root take the same lock.
+                lock (this.m_RootKey)
+                    tmp.Close();
 
                 // Read once under no lock, so a handler removed concurrently may still be invoked.
                 if (this.KeyChangedEvent != null)

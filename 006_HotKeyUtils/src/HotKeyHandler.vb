@@ -1,12 +1,11 @@
 Imports System.Runtime.InteropServices
 
 ''' <summary>
-''' Registers one global hotkey on a window handle of its own and raises HotKeyPressed each time
-''' the key is pressed, until Dispose unregisters it.
+''' Registers one global hotkey on a window handle of its own (a hidden control's, which Mono can
+''' also destroy) and raises HotKeyPressed each time the key is pressed, until Dispose unregisters it.
 ''' </summary>
 Public Class HotKeyHandler
-    Inherits NativeWindow
-    Implements IDisposable
+    Inherits Control
 
     Private Const WM_HOTKEY As Integer = &H312
     Private Const MOD_ALT As Integer = &H1
@@ -29,10 +28,6 @@ Public Class HotKeyHandler
         If ctrl Then modifiers = modifiers Or MOD_CONTROL
         If shift Then modifiers = modifiers Or MOD_SHIFT
         If windows Then modifiers = modifiers Or MOD_WIN
-
-        Dim cp As New CreateParams
-        cp.Caption = "HotKeyHandler"
-        Me.CreateHandle(cp)
         RegisterHotKey(Me.Handle, HOTKEY_ID, modifiers, keyCode)
     End Sub
 
@@ -43,9 +38,9 @@ Public Class HotKeyHandler
         MyBase.WndProc(m)
     End Sub
 
-    Public Sub Dispose() Implements IDisposable.Dispose
-        UnregisterHotKey(Me.Handle, HOTKEY_ID)
-        Me.DestroyHandle()
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing Then UnregisterHotKey(Me.Handle, HOTKEY_ID)
+        MyBase.Dispose(disposing)
     End Sub
 
 End Class
