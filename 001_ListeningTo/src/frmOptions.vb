@@ -108,7 +108,11 @@ Partial Public Class frmOptions
    End Sub
 
    Private Sub delSignature_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles delSignature.Click
-      Me.navigateSignatures.BindingManager.RemoveAt(Me.navigateSignatures.BindingManager.Position)
+      Dim index As Integer = Me.navigateSignatures.BindingManager.Position
+      ' Mono's CurrencyManager keeps a position past the end when the last row is removed, so the
+      ' position moves off that row first.
+      If index = Me.navigateSignatures.BindingManager.Count - 1 Then Me.navigateSignatures.BindingManager.Position = index - 1
+      Me.navigateSignatures.BindingManager.RemoveAt(index)
       ' Refresh redraws the nav bar and bound boxes for the new position and count.
       Me.navigateSignatures.BindingManager.Refresh()
    End Sub

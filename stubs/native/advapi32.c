@@ -1,8 +1,8 @@
 /*
  * Stand-in for advapi32.dll's RegNotifyChangeKeyValue, for Mono on Linux, where Windows DLLs do
  * not exist. Mono keeps the registry in files under ~/.mono/registry; this returns 0 at once and
- * signals the event from a thread of its own when anything in the user's store changes (Mono
- * gives RegistryKey no native handle, so the whole store is watched).
+ * signals the event from a thread of its own, in the caller's application domain, when anything in
+ * the user's store changes (Mono gives RegistryKey no native handle, so the whole store is watched).
  */
 #include <dirent.h>
 #include <pthread.h>
@@ -14,7 +14,7 @@
 #include <sys/stat.h>
 #include <unistd.h>
 
-void *mono_get_root_domain(void);
+void *mono_domain_get(void);
 void *mono_thread_attach(void *domain);
 void *mono_get_corlib(void);
 void *mono_class_from_name(void *image, const char *name_space, const char *name);
@@ -22,6 +22,7 @@ void *mono_class_get_method_from_name(void *klass, const char *name, int param_c
 void *mono_runtime_invoke(void *method, void *obj, void **params, void **exc);
 
 struct watch {
+    void *domain;
     int fd;
     void *event;
 };
@@ -53,7 +54,7 @@ static void *wait_for_change(void *arg)
 
     read(w->fd, buffer, sizeof buffer);
     close(w->fd);
-    mono_thread_attach(mono_get_root_domain());
+    mono_thread_attach(w->domain);
     klass = mono_class_from_name(mono_get_corlib(), "System.Threading", "NativeEventCalls");
     method = mono_class_get_method_from_name(klass, "SetEvent_internal", 1);
     params[0] = &w->event;
@@ -71,6 +72,7 @@ int RegNotifyChangeKeyValue(void *key, int watchSubtree, int notifyFilter, void 
 
     snprintf(store, sizeof store, "%s/.mono/registry/CurrentUser", home ? home : ".");
     w = malloc(sizeof *w);
+    w->domain = mono_domain_get();
     w->fd = inotify_init1(IN_CLOEXEC);
     w->event = notifyEvent;
     if (w->fd < 0) {

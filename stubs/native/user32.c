@@ -1,7 +1,8 @@
 /*
  * Stand-in for user32.dll's RegisterHotKey and UnregisterHotKey, for Mono on Linux, where Windows
  * DLLs do not exist. A registration grabs its key on the X root window from a thread and Display
- * of its own, and posts WM_HOTKEY (wParam = the id) to the registering window on each press.
+ * of its own, and posts WM_HOTKEY (wParam = the id) to the registering window, in the caller's
+ * application domain, on each press.
  */
 #include <X11/Xlib.h>
 #include <X11/keysym.h>
@@ -10,7 +11,7 @@
 #include <stdint.h>
 #include <stdlib.h>
 
-void *mono_get_root_domain(void);
+void *mono_domain_get(void);
 void *mono_thread_attach(void *domain);
 void *mono_image_loaded(const char *name);
 void *mono_class_from_name(void *image, const char *name_space, const char *name);
@@ -20,6 +21,7 @@ void *mono_runtime_invoke(void *method, void *obj, void **params, void **exc);
 #define WM_HOTKEY 0x312
 
 struct hotkey {
+    void *domain;
     void *hwnd;
     intptr_t id;
     Display *display;
@@ -48,7 +50,7 @@ static void post_hotkey(struct hotkey *h)
     int msg = WM_HOTKEY;
     intptr_t lparam = 0;
 
-    mono_thread_attach(mono_get_root_domain());
+    mono_thread_attach(h->domain);
     klass = mono_class_from_name(mono_image_loaded("System.Windows.Forms"), "System.Windows.Forms", "XplatUI");
     method = mono_class_get_method_from_name(klass, "PostMessage", 4);
     params[0] = &h->hwnd;
@@ -65,8 +67,6 @@ static void *grab_loop(void *arg)
     struct pollfd connection = { ConnectionNumber(h->display), POLLIN, 0 };
     XEvent event;
 
-    XGrabKey(h->display, h->code, h->modifiers, root, True, GrabModeAsync, GrabModeAsync);
-    XSync(h->display, False);
     while (!h->stop) {
         while (XPending(h->display)) {
             XNextEvent(h->display, &event);
@@ -95,12 +95,15 @@ int RegisterHotKey(void *hWnd, int id, unsigned int fsModifiers, unsigned int vk
         return 0;
     }
     h = calloc(1, sizeof *h);
+    h->domain = mono_domain_get();
     h->hwnd = hWnd;
     h->id = id;
     h->display = display;
     h->code = code;
     h->modifiers = ((fsModifiers & 1) ? Mod1Mask : 0) | ((fsModifiers & 2) ? ControlMask : 0) |
                    ((fsModifiers & 4) ? ShiftMask : 0) | ((fsModifiers & 8) ? Mod4Mask : 0);
+    XGrabKey(display, code, h->modifiers, DefaultRootWindow(display), True, GrabModeAsync, GrabModeAsync);
+    XSync(display, False);
     pthread_mutex_lock(&hotkeys_lock);
     h->next = hotkeys;
     hotkeys = h;
