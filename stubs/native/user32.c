@@ -44,8 +44,11 @@ static KeySym keysym_of(unsigned int vk)
     return NoSymbol;
 }
 
-static void post_hotkey(struct hotkey *h)
+/* Runs on a short thread of its own, with a copy of the registration, so that the runtime never
+ * waits for the grabbing thread. */
+static void *post_hotkey(void *arg)
 {
+    struct hotkey *h = arg;
     void *klass, *method, *params[4];
     int msg = WM_HOTKEY;
     intptr_t lparam = 0;
@@ -58,6 +61,8 @@ static void post_hotkey(struct hotkey *h)
     params[2] = &h->id;
     params[3] = &lparam;
     mono_runtime_invoke(method, NULL, params, NULL);
+    free(h);
+    return NULL;
 }
 
 static void *grab_loop(void *arg)
@@ -66,12 +71,18 @@ static void *grab_loop(void *arg)
     Window root = DefaultRootWindow(h->display);
     struct pollfd connection = { ConnectionNumber(h->display), POLLIN, 0 };
     XEvent event;
+    pthread_t poster;
+    struct hotkey *copy;
 
     while (!h->stop) {
         while (XPending(h->display)) {
             XNextEvent(h->display, &event);
-            if (event.type == KeyPress)
-                post_hotkey(h);
+            if (event.type != KeyPress)
+                continue;
+            copy = malloc(sizeof *copy);
+            *copy = *h;
+            if (pthread_create(&poster, NULL, post_hotkey, copy) == 0)
+                pthread_detach(poster);
         }
         poll(&connection, 1, 100);
     }
