@@ -6,6 +6,11 @@ Imports Xunit
 
 Public Class OptionsDialogTests
 
+    ''' <summary>The previews read the player's key, which the player creates before the program starts.</summary>
+    Public Sub New()
+        Player.Stop()
+    End Sub
+
     Private Shared Function NewDialog(ByVal current As Settings, Optional ByVal page As Integer = 0) As frmOptions
         Dim frm As New frmOptions
         frm.DataExchangeIn(current)
