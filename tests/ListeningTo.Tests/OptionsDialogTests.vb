@@ -82,6 +82,7 @@ Public Class OptionsDialogTests
         Dim current As New Settings
         Using frm As frmOptions = NewDialog(current, 1)
             frm.newSignature.PerformClick()
+            frm.openFile.InitialDirectory = Path.GetTempPath()
             Dim answer As New Timer With {.Interval = 1000}
             AddHandler answer.Tick, Sub()
                                         answer.Stop()
