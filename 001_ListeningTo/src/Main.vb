@@ -93,13 +93,15 @@ Module Main
             myFrm.ShowInTaskbar = False
             myFrm.Hide()
             ' Edited values are copied back only after the dialog closes, then the hotkey is
-            ' rebuilt from them and saved. Any exception is written only to debug output.
+            ' rebuilt from them and saved. Any exception is written to debug output and shown to the
+            ' user, since the changes were then not applied or not saved.
             myFrm.DataExchangeOut(appSettings)
             SetupHotkey()
             Persist()
         Catch ex As Exception
             Debug.WriteLine(ex.ToString)
             Debug.WriteLine(ex.StackTrace)
+            MessageBox.Show(ex.Message, "ListeningTo", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
 

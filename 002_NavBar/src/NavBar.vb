@@ -183,4 +183,21 @@ Public Class myDropDown
 
    End Sub
 
+   ''' <summary>
+   ''' While ReadOnly, presses of the left button (WM_LBUTTONDOWN, WM_LBUTTONDBLCLK) and keys are
+   ''' not handled, so the list does not open and the value does not change.
+   ''' </summary>
+   Protected Overrides Sub WndProc(ByRef m As System.Windows.Forms.Message)
+      If m_ReadOnly AndAlso (m.Msg = &H201 OrElse m.Msg = &H203) Then Return
+      MyBase.WndProc(m)
+   End Sub
+
+   Protected Overrides Sub OnKeyDown(ByVal e As System.Windows.Forms.KeyEventArgs)
+      If m_ReadOnly Then e.Handled = True Else MyBase.OnKeyDown(e)
+   End Sub
+
+   Protected Overrides Sub OnKeyPress(ByVal e As System.Windows.Forms.KeyPressEventArgs)
+      If m_ReadOnly Then e.Handled = True Else MyBase.OnKeyPress(e)
+   End Sub
+
 End Class

@@ -87,10 +87,10 @@ Public Class WMPBloggerInfo
     ''' the stored fields are Nothing, so any non-empty reading counts as a change.
     ''' </summary>
     Public Sub RefreshMetaData()
-        Dim strAlbum As String
-        Dim strAuthor As String
-        Dim strDurationString As String
-        Dim strTitle As String
+        Dim strAlbum As String = "No Album"
+        Dim strAuthor As String = "No Author"
+        Dim strDurationString As String = "No Duration"
+        Dim strTitle As String = "No Title"
         Dim blAvailable As Boolean
 
         ' Under Mono, closing a key drops every open handle to it in this process, so the reads
@@ -98,9 +98,10 @@ Public Class WMPBloggerInfo
         SyncLock Registry.CurrentUser
             Dim sKey As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\Microsoft\MediaPlayer\CurrentMetadata", False)
 
-            ' A key with no values means no metadata. The reads below then return the placeholder
-            ' defaults, so the stored fields hold "No Album" and the like.
-            If sKey.GetValueNames().GetLength(0) = 0 Then
+            ' A key with no values, or no key at all (the player has not run yet), means no metadata.
+            ' The strings then keep the placeholder defaults, so the stored fields hold "No Album"
+            ' and the like.
+            If sKey Is Nothing OrElse sKey.GetValueNames().GetLength(0) = 0 Then
                 'MetaData Not avaialable (wmp just closed, sending done blank cuz it better not be doing that)
                 blAvailable = False
 
@@ -109,14 +110,16 @@ Public Class WMPBloggerInfo
                 blAvailable = True
 
             End If
-            With sKey
-                strAlbum = .GetValue("Album", "No Album")
-                strAuthor = .GetValue("Author", "No Author")
-                strDurationString = .GetValue("durationString", "No Duration")
-                strTitle = .GetValue("Title", "No Title")
-            End With
-            ' Closing the key lets the next read see the registry as it is then.
-            sKey.Close()
+            If Not sKey Is Nothing Then
+                With sKey
+                    strAlbum = .GetValue("Album", strAlbum)
+                    strAuthor = .GetValue("Author", strAuthor)
+                    strDurationString = .GetValue("durationString", strDurationString)
+                    strTitle = .GetValue("Title", strTitle)
+                End With
+                ' Closing the key lets the next read see the registry as it is then.
+                sKey.Close()
+            End If
         End SyncLock
 
         'MetaData has changed or is available

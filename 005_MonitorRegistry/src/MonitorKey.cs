@@ -42,10 +42,11 @@ namespace MonitorRegistry
         // Start Continuous monitoring
         public void StartLoop() 
         {
-            // Never returns and ignores failures, so a failing notify call is retried immediately
-            // in a tight loop.
+            // Never returns; a failing notify call (as for a subkey that does not exist yet) is
+            // retried a second later.
             while (true)
-                this.WaitForChange();
+                if (!this.WaitForChange())
+                    Thread.Sleep(1000);
         }
 
         // Does a single call to RegNotifyChangeKeyValue and waits until a key is changed.
@@ -70,9 +71,9 @@ namespace MonitorRegistry
             // RegistryKey exposes no public native handle, so the private field is read by
             // reflection.
             field = rkType.GetField("hkey", BindingFlags.Instance | BindingFlags.NonPublic);
-            // The field holds a SafeRegistryHandle; where there is no such field or handle, a zero
-            // IntPtr is passed instead.
-            keyHandle = (field?.GetValue(tmp) as System.Runtime.InteropServices.SafeHandle)?.DangerousGetHandle() ?? IntPtr.Zero;
+            // The field holds a SafeRegistryHandle; where there is no such field, key or handle, a
+            // zero IntPtr is passed instead.
+            keyHandle = ((tmp == null ? null : field?.GetValue(tmp)) as System.Runtime.InteropServices.SafeHandle)?.DangerousGetHandle() ?? IntPtr.Zero;
 
             // Watches the whole subtree for name, attribute, value and security changes,
             // signalling the event asynchronously.
@@ -90,17 +91,19 @@ namespace MonitorRegistry
             {
                 // Blocks the calling thread until the event is signalled; there is no timeout.
                 Handle.WaitOne();
+                Handle.Close();
                 // Closed once the change is seen: under Mono a key left open keeps its first
                 // reading for every later open of it in this process, and closing it drops every
                 // open handle to that key, so readers of the same root take the same lock.
                 lock (this.m_RootKey)
-                    tmp.Close();
+                    tmp?.Close();
 
-                // Read once under no lock, so a handler removed concurrently may still be invoked.
-                if (this.KeyChangedEvent != null)
+                // Read once into a local, so a handler removed concurrently may still be invoked.
+                EventHandler handler = this.KeyChangedEvent;
+                if (handler != null)
                 {
                     // Trigger the Event
-                    this.KeyChangedEvent(this, new EventArgs());
+                    handler(this, new EventArgs());
                 }
                 return (true);
 
@@ -109,6 +112,9 @@ namespace MonitorRegistry
             {
                 // A nonzero result is only written to debug output; no event is raised.
                 System.Diagnostics.Debug.WriteLine(result);
+                Handle.Close();
+                lock (this.m_RootKey)
+                    tmp?.Close();
                 return (false);
             }
         }

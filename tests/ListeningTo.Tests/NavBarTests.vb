@@ -76,4 +76,22 @@ Public Class NavBarTests
         Assert.Equal(1, opened)
     End Sub
 
+    <Fact>
+    Public Sub ReadOnlyDropDownNeitherOpensNorChangesOnAClickOrAKey()
+        Using form As New Form
+            Dim box As New NavBar.myDropDown With {.DropDownStyle = ComboBoxStyle.DropDownList, .ReadOnly = True}
+            box.Items.AddRange({"one", "two"})
+            box.SelectedIndex = 0
+            form.Controls.Add(box)
+            form.Show()
+            Dim flags As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
+            ' WM_LBUTTONDOWN with the left button held, at the box's top left corner.
+            GetType(Control).GetMethod("WndProc", flags).Invoke(box, {Message.Create(box.Handle, &H201, New IntPtr(1), IntPtr.Zero)})
+            Assert.False(box.DroppedDown)
+            GetType(Control).GetMethod("OnKeyDown", flags).Invoke(box, {New KeyEventArgs(Keys.Down)})
+            GetType(Control).GetMethod("OnKeyPress", flags).Invoke(box, {New KeyPressEventArgs("t"c)})
+            Assert.Equal(0, box.SelectedIndex)
+        End Using
+    End Sub
+
 End Class

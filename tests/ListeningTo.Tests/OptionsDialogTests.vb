@@ -29,6 +29,33 @@ Public Class OptionsDialogTests
     End Sub
 
     <Fact>
+    Public Sub TrackChangeWithNoWindowOrAfterDisposeCreatesNoWindowAndDoesNotThrow()
+        Dim frm As New frmOptions
+        frm.DataExchangeIn(New Settings)
+        frm.messengerFormat.Text = "{Title}"
+        Dim failure As Exception = Nothing
+        Dim change As Action(Of String) = Sub(title)
+                                              Player.Play("Album A", "Author B", title, "1:23")
+                                              Dim watcher As New Threading.Thread(Sub()
+                                                                                      Try
+                                                                                          frm.musicInfo.RefreshMetaData()
+                                                                                      Catch ex As Exception
+                                                                                          failure = ex
+                                                                                      End Try
+                                                                                  End Sub) With {.IsBackground = True}
+                                              watcher.Start()
+                                              Assert.True(watcher.Join(5000))
+                                          End Sub
+        change("Title D")
+        Assert.False(frm.IsHandleCreated)
+        Assert.Equal("Title D", frm.previewFormat.Text)
+
+        frm.Dispose()
+        change("Title E")
+        Assert.Null(failure)
+    End Sub
+
+    <Fact>
     Public Sub KeyPressedInTheKeyBoxShowsItsCodeAndClearsTheBox()
         Using frm As frmOptions = NewDialog(New Settings)
             frm.hotKey.Text = "x"

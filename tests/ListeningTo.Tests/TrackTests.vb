@@ -71,8 +71,16 @@ Public Class TrackTests
             Assert.Equal(3, changes)
             Assert.False(info.MetadataAvailable)
             Assert.Equal("No Title", info.Title)
+
+            ' A missing key (the player has never run) reads the same as one with no values.
+            SyncLock Registry.CurrentUser
+                Registry.CurrentUser.DeleteSubKey("Software\Microsoft\MediaPlayer\CurrentMetadata")
+            End SyncLock
+            Assert.Equal("No Title (No Album)", info.ToString("{Title} ({Album})"))
+            Assert.Equal(3, changes)
         Finally
             info.Dispose()
+            Player.Stop()
         End Try
     End Sub
 
@@ -92,14 +100,29 @@ Public Class TrackTests
         AddHandler watched.KeyChanged, Sub() changed = True
         Dim watcher As New Thread(AddressOf watched.StartLoop)
         watcher.Start()
+        ' A watcher of a subkey that does not exist keeps running through the same change.
+        Dim missing As New MonitorRegistry.MonitorKey("Software\ListeningToTests\Missing", Registry.CurrentUser)
+        Dim failure As Exception = Nothing
+        Dim missingWatcher As New Thread(Sub()
+                                             Try
+                                                 missing.StartLoop()
+                                             Catch ex As Exception When Not TypeOf ex Is ThreadAbortException
+                                                 failure = ex
+                                             End Try
+                                         End Sub)
+        missingWatcher.Start()
         Try
             Thread.Sleep(500)
             Dim child As RegistryKey = Registry.CurrentUser.CreateSubKey("Software\ListeningToTests\Child")
             child.SetValue("Value", Now.Ticks.ToString())
             child.Close()
             Assert.True(Player.WaitFor(Function() changed))
+            Thread.Sleep(500)
+            Assert.Null(failure)
+            Assert.True(missingWatcher.IsAlive)
         Finally
             watcher.Abort()
+            missingWatcher.Abort()
         End Try
     End Sub
 
