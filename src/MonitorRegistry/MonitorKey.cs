@@ -11,22 +11,7 @@ namespace MonitorRegistry
     /// </summary>
     public class MonitorKey
     {
-        private EventHandler KeyChangedEvent;
-        public virtual event EventHandler KeyChanged
-        {
-            [System.Runtime.CompilerServices.MethodImplAttribute(
-                System.Runtime.CompilerServices.MethodImplOptions.Synchronized)]
-            add
-            {
-                KeyChangedEvent += value;
-            }
-            [System.Runtime.CompilerServices.MethodImplAttribute(
-                System.Runtime.CompilerServices.MethodImplOptions.Synchronized)]
-            remove
-            {
-                KeyChangedEvent -= value;
-            }
-        }
+        public virtual event EventHandler KeyChanged;
 
         /// <summary>
         /// Constructor for MonitorKey, this will only monitor
@@ -57,7 +42,7 @@ namespace MonitorRegistry
             IntPtr keyHandle;
 
             // Create an autoreset event to wait for the key to change.
-            AutoResetEvent Handle = new AutoResetEvent(false);
+            AutoResetEvent notifyEvent = new AutoResetEvent(false);
 
             // Open the subkey for reading...  note this doesn't make sense;
             // but RegNotifyChangeKeyValue requires a KEY_QUERY_VALUE
@@ -67,10 +52,9 @@ namespace MonitorRegistry
             tmp = this.m_RootKey.OpenSubKey(this.m_SubKey, false);
 
             // Get a IntPtr to the hkey to pass in
-            var rkType = typeof(RegistryKey);
             // RegistryKey exposes no public native handle, so the private field is read by
             // reflection.
-            field = rkType.GetField("hkey", BindingFlags.Instance | BindingFlags.NonPublic);
+            field = typeof(RegistryKey).GetField("hkey", BindingFlags.Instance | BindingFlags.NonPublic);
             // The field holds a SafeRegistryHandle; where there is no such field, key or handle, a
             // zero IntPtr is passed instead.
             keyHandle = ((tmp == null ? null : field?.GetValue(tmp)) as System.Runtime.InteropServices.SafeHandle)?.DangerousGetHandle() ?? IntPtr.Zero;
@@ -84,14 +68,14 @@ namespace MonitorRegistry
                 NativeMethods.NotifyFilterFlags.REG_NOTIFY_CHANGE_ATTRIBUTES |
                 NativeMethods.NotifyFilterFlags.REG_NOTIFY_CHANGE_LAST_SET |
                 NativeMethods.NotifyFilterFlags.REG_NOTIFY_CHANGE_SECURITY,
-                Handle.Handle,
+                notifyEvent.Handle,
                 true);
 
             if (result == 0)
             {
                 // Blocks the calling thread until the event is signalled; there is no timeout.
-                Handle.WaitOne();
-                Handle.Close();
+                notifyEvent.WaitOne();
+                notifyEvent.Close();
                 // Closed once the change is seen: under Mono a key left open keeps its first
                 // reading for every later open of it in this process, and closing it drops every
                 // open handle to that key, so readers of the same root take the same lock.
@@ -99,7 +83,7 @@ namespace MonitorRegistry
                     tmp?.Close();
 
                 // Read once into a local, so a handler removed concurrently may still be invoked.
-                EventHandler handler = this.KeyChangedEvent;
+                EventHandler handler = this.KeyChanged;
                 if (handler != null)
                 {
                     // Trigger the Event
@@ -112,7 +96,7 @@ namespace MonitorRegistry
             {
                 // A nonzero result is only written to debug output; no event is raised.
                 System.Diagnostics.Debug.WriteLine(result);
-                Handle.Close();
+                notifyEvent.Close();
                 lock (this.m_RootKey)
                     tmp?.Close();
                 return (false);
