@@ -119,13 +119,12 @@ Partial Public Class frmOptions
 
    Private Sub newSignature_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles newSignature.Click
       Dim sigFile As New SignatureFile
-      Dim idx As Integer
       With sigFile
          .FileName = "default.htm"
          .NameFormat = "{Author} {Title} {Album}"
          .NoMusicName = Environment.UserName
       End With
-      idx = Me.m_SigFiles.Add(sigFile)
+      Me.m_SigFiles.Add(sigFile)
       Me.navigateSignatures.BindingManager.Refresh()
    End Sub
 
